@@ -1,0 +1,196 @@
+Imports System.IO
+Imports System.Runtime.InteropServices
+
+
+Public Class Form1
+    Dim encastellano As Boolean = True
+
+    Public Declare Function NumeroDePaginasEnFicheroPdf Lib "usarmupdf.dll" Alias "NumPagsInPdf@4" (ByVal fichpdf As String) As Integer
+    Dim trabajando As Boolean
+    Dim extensionpdf As String = "pdf"
+
+    Dim comoterminar As String
+    Dim cantprocesados As UInt32 = 0
+
+    Dim canttotalficheros As Integer
+
+    Dim parar As Boolean = False
+    Dim hilo As System.Threading.Thread
+
+    Dim idiom As New Idiomas
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+
+        Dim s As New FolderBrowserDialog()
+        s.RootFolder = System.Environment.SpecialFolder.MyComputer
+        s.Description = idiom.DondePdfs
+        If s.ShowDialog <> Windows.Forms.DialogResult.OK Then
+            Me.Button2.Enabled = False
+            s.Dispose()
+            Exit Sub
+        End If
+
+        Me.TextBox1.Text = s.SelectedPath
+        Me.Button2.Enabled = True
+        s.Dispose()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        cantprocesados = 0
+
+        If trabajando = False Then
+            ' The closing text is read once, so editing the box during a run has no effect.
+            comoterminar = Me.TextBox2.Text
+
+            hilo = New System.Threading.Thread(AddressOf subproceso)
+            parar = False
+            hilo.Start()
+            Me.Button2.Text = idiom.Cancelar
+            trabajando = True
+
+        Else
+            trabajando = False
+            parar = True
+            ' Waits for the worker to stop before the button is relabelled.
+            hilo.Join()
+            Me.Button2.Text = idiom.Proceder
+
+        End If
+    End Sub
+
+    Private Sub subproceso()
+        Dim i As Integer = 0
+        canttotalficheros = 0
+        Dim lista As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
+        ' The whole list is read before any rename, so renamed files are not visited again in this
+        ' run.
+        lista = My.Computer.FileSystem.GetFiles(Me.TextBox1.Text, FileIO.SearchOption.SearchAllSubDirectories, "*.pdf")
+        canttotalficheros = lista.Count
+
+        While i < lista.Count
+            ' Cancel is only checked between files, so the current file always finishes.
+            If parar = True Then Exit Sub
+            procesarunfichero(lista(i).ToString())
+            i += 1
+        End While
+
+        trabajando = False
+        Me.Button2.Text = idiom.Proceder
+    End Sub
+
+    Private Sub procesarunfichero(ByRef rutaalfichero As String)
+        Me.Label3.Text = idiom.Procesando + rutaalfichero
+        cantprocesados += 1
+        Me.Label2.Text = idiom.Procesados + cantprocesados.ToString + idiom.De1 + canttotalficheros.ToString + idiom.Ficheros1
+        Dim nombresinext = Path.GetFileNameWithoutExtension(rutaalfichero)
+        'Si se quiere poner un texto al final y ya el fichero acaba con esto, no se hace nada
+        If nombresinext.EndsWith(comoterminar) And comoterminar.Length > 0 Then
+            Exit Sub
+        End If
+
+        Dim separador As String
+        ' With no closing text the name ends in the page count, as in "informe - 12.pdf".
+        If comoterminar.Length > 0 Then
+            separador = " "
+        Else
+            separador = ""
+        End If
+
+        Dim numpags As Integer = obtenernumerodepaginas(rutaalfichero)
+        'Si no se puede obtener el numero de paginas no se hace nada
+        If numpags < 1 Then Exit Sub
+
+        Dim directoriosinsep As String
+        ' A root folder such as "C:\" already ends with the separator, so none is added.
+        If Path.GetDirectoryName(rutaalfichero).EndsWith(Path.DirectorySeparatorChar.ToString) Then
+            directoriosinsep = ""
+        Else
+            directoriosinsep = Path.DirectorySeparatorChar.ToString
+        End If
+        Dim nombredestino As String = Path.GetDirectoryName(rutaalfichero) + directoriosinsep + nombresinext + " - " + numpags.ToString() + separador + comoterminar + "." + extensionpdf
+        Dim contais As Integer = 1
+
+        ' Adds a counter until the name is free. For "informe.pdf" with 12 pages and "pag", it
+        ' tries "informe - 12 pag.pdf", then "informe_1 - 12 pag.pdf", then "informe_2 - 12
+        ' pag.pdf".
+        While My.Computer.FileSystem.FileExists(nombredestino)
+            nombredestino = Path.GetDirectoryName(rutaalfichero) + directoriosinsep + nombresinext + "_" + contais.ToString + " - " + numpags.ToString() + separador + comoterminar + "." + extensionpdf
+            contais += 1
+        End While
+
+        Rename(rutaalfichero, nombredestino)
+
+    End Sub
+
+    Private Function obtenernumerodepaginas(ByVal ficheropdf As String) As Integer
+
+        Return NumeroDePaginasEnFicheroPdf(ficheropdf)
+
+    End Function
+
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Must run before any Idiomas field is read.
+        idiom.rellenar(encastellano)
+        Me.Text = idiom.TituloVentana
+
+        Label1.Text = idiom.DirectorioContenedor
+        Me.Button1.Text = idiom.Examinar
+        Me.Label4.Text = idiom.CadenaFinal
+        Me.Button2.Enabled = False
+        ' The worker thread in subproceso writes Label2, Label3 and Button2 directly, so the
+        ' cross-thread check is turned off here.
+        System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+        Me.Button2.Text = idiom.Proceder
+        Me.comoterminar = idiom.FinalPorDefecto
+        Me.TextBox2.Text = comoterminar
+    End Sub
+End Class
+
+
+Public Class Idiomas
+    Public TituloVentana As String
+    Public DirectorioContenedor As String
+    Public Examinar As String
+    Public CadenaFinal As String
+    Public Proceder As String
+    Public FinalPorDefecto As String
+    Public Procesando As String
+    Public Procesados As String
+    Public Ficheros1 As String
+    Public De1 As String
+    Public Cancelar As String
+    Public DondePdfs As String
+
+    Public Sub rellenar(ByVal EnCastellano As Boolean)
+        If EnCastellano = True Then
+            TituloVentana = "SytaTor por Marta Gil Soto"
+            DirectorioContenedor = "Directorio que contiene los ficheros pdf:"
+            Examinar = "Examinar..."
+            CadenaFinal = "Texto final:"
+            Proceder = "Hacer la tarea"
+            FinalPorDefecto = "pág"
+            Procesando = "Procesando: "
+            Procesados = "Procesados: "
+            Ficheros1 = " ficheros."
+            De1 = " de "
+            Cancelar = "Cancelar"
+            DondePdfs = "Dónde están los ficheros pdf"
+        Else
+            TituloVentana = "SytaTor by Marta Gil Soto"
+            DirectorioContenedor = "Folder that contains the pdf files:"
+            Examinar = "Examine..."
+            CadenaFinal = "Final text:"
+            Proceder = "Do the task"
+            FinalPorDefecto = "pag"
+            Procesando = "Processing: "
+            Procesados = "Processed: "
+            Ficheros1 = " files"
+            De1 = " of "
+            Cancelar = "Cancel"
+            DondePdfs = "Where are the pdf files"
+        End If
+
+    End Sub
+
+End Class
