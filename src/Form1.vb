@@ -75,13 +75,18 @@ Public Class Form1
         End While
 
         trabajando = False
-        Me.Button2.Text = idiom.Proceder
+        ponertexto(Me.Button2, idiom.Proceder)
+    End Sub
+
+    ' Hands a text to a control on the window's thread, without waiting for it.
+    Private Sub ponertexto(ByVal control As Control, ByVal texto As String)
+        Me.BeginInvoke(Sub() control.Text = texto)
     End Sub
 
     Private Sub procesarunfichero(ByRef rutaalfichero As String)
-        Me.Label3.Text = idiom.Procesando + rutaalfichero
+        ponertexto(Me.Label3, idiom.Procesando + rutaalfichero)
         cantprocesados += 1
-        Me.Label2.Text = idiom.Procesados + cantprocesados.ToString + idiom.De1 + canttotalficheros.ToString + idiom.Ficheros1
+        ponertexto(Me.Label2, idiom.Procesados + cantprocesados.ToString + idiom.De1 + canttotalficheros.ToString + idiom.Ficheros1)
         Dim nombresinext = Path.GetFileNameWithoutExtension(rutaalfichero)
         'Si se quiere poner un texto al final y ya el fichero acaba con esto, no se hace nada
         If nombresinext.EndsWith(comoterminar) And comoterminar.Length > 0 Then
@@ -138,8 +143,8 @@ Public Class Form1
         Me.Button1.Text = idiom.Examinar
         Me.Label4.Text = idiom.CadenaFinal
         Me.Button2.Enabled = False
-        ' The worker thread in subproceso writes Label2, Label3 and Button2 directly, so the
-        ' cross-thread check is turned off here.
+        ' The worker thread in subproceso hands its writes to Label2, Label3 and Button2 to this
+        ' thread through ponertexto; it still reads TextBox1 directly.
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
         Me.Button2.Text = idiom.Proceder
         Me.comoterminar = idiom.FinalPorDefecto
