@@ -65,9 +65,10 @@ Public Class Form1Tests
             HacerLaTarea(formulario, carpeta, "pág")
             Assert.True(Esperar(Function() Control(formulario, "Button2").Text = "Hacer la tarea"))
 
-            Assert.Contains("informe - 3 pág.pdf", Nombres(carpeta))
-            Assert.Contains(Path.Combine("sub", "carta - 1 pág.pdf"), Nombres(carpeta))
-            Assert.Equal(998, Nombres(carpeta).Count(Function(n) n.EndsWith(" - 2 pág.pdf")))
+            Dim ficheros As String() = Nombres(carpeta)
+            Assert.Contains("informe - 3 pág.pdf", ficheros)
+            Assert.Contains(Path.Combine("sub", "carta - 1 pág.pdf"), ficheros)
+            Assert.Equal(998, ficheros.Count(Function(n) n.EndsWith(" - 2 pág.pdf")))
             Assert.Equal("Procesados: 1000 de 1000 ficheros.", Control(formulario, "Label2").Text)
             Assert.StartsWith("Procesando: " + carpeta, Control(formulario, "Label3").Text)
         End Using
