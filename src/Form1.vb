@@ -44,9 +44,10 @@ Public Class Form1
 
             hilo = New System.Threading.Thread(AddressOf subproceso)
             parar = False
+            ' Set before the start, so that a worker that ends at once leaves it False.
+            trabajando = True
             hilo.Start()
             Me.Button2.Text = idiom.Cancelar
-            trabajando = True
 
         Else
             trabajando = False
@@ -64,7 +65,14 @@ Public Class Form1
         Dim lista As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         ' The whole list is read before any rename, so renamed files are not visited again in this
         ' run.
-        lista = My.Computer.FileSystem.GetFiles(Me.TextBox1.Text, FileIO.SearchOption.SearchAllSubDirectories, "*.pdf")
+        Try
+            lista = My.Computer.FileSystem.GetFiles(Me.TextBox1.Text, FileIO.SearchOption.SearchAllSubDirectories, "*.pdf")
+        Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException
+            ' A folder that can't be read, or one of its subfolders, ends the run with nothing
+            ' renamed, and the reason is shown.
+            ponertexto(Me.Label3, ex.Message)
+            lista = New List(Of String)().AsReadOnly()
+        End Try
         canttotalficheros = lista.Count
 
         While i < lista.Count
@@ -79,8 +87,12 @@ Public Class Form1
     End Sub
 
     ' Hands a text to a control on the window's thread, without waiting for it.
+    ' Once the window is closed there is nothing to show, and the worker goes on.
     Private Sub ponertexto(ByVal control As Control, ByVal texto As String)
-        Me.BeginInvoke(Sub() control.Text = texto)
+        Try
+            Me.BeginInvoke(Sub() control.Text = texto)
+        Catch ex As InvalidOperationException
+        End Try
     End Sub
 
     Private Sub procesarunfichero(ByRef rutaalfichero As String)
@@ -123,7 +135,11 @@ Public Class Form1
             contais += 1
         End While
 
-        Rename(rutaalfichero, nombredestino)
+        ' A file that can't be renamed, as one open in another program, keeps its name.
+        Try
+            Rename(rutaalfichero, nombredestino)
+        Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException
+        End Try
 
     End Sub
 

@@ -82,14 +82,22 @@ Public Class Form1Tests
         EscribirPdf(Path.Combine(carpeta, "informe.pdf"), 3)
         EscribirPdf(Path.Combine(carpeta, "informe - 3 pág.pdf"), 5)
         File.WriteAllText(Path.Combine(carpeta, "roto.pdf"), "no es un pdf")
+        Dim largo As String = New String("l"c, 250) + ".pdf"
+        EscribirPdf(Path.Combine(carpeta, largo), 1)
         Dim sinfinal As String = CarpetaNueva()
         EscribirPdf(Path.Combine(sinfinal, "informe.pdf"), 3)
         Using formulario As Form1 = MostrarFormulario()
             ' A name that already ends in the closing text is left alone, a taken name gets a
-            ' counter, and a file that can't be read as a PDF keeps its name.
+            ' counter, and a file that can't be read as a PDF or can't be renamed (here, as the
+            ' new name would be too long) keeps its name.
             HacerLaTarea(formulario, carpeta, "pág")
             Assert.True(Esperar(Function() Control(formulario, "Button2").Text = "Hacer la tarea"))
-            Assert.Equal({"hecho pág.pdf", "informe - 3 pág.pdf", "informe_1 - 3 pág.pdf", "roto.pdf"}, Nombres(carpeta))
+            Assert.Equal({"hecho pág.pdf", "informe - 3 pág.pdf", "informe_1 - 3 pág.pdf", largo, "roto.pdf"}, Nombres(carpeta))
+
+            ' A folder that can't be read ends the run with its reason, and the window stays.
+            HacerLaTarea(formulario, Path.Combine(carpeta, "no existe"), "pág")
+            Assert.True(Esperar(Function() Control(formulario, "Label3").Text.Contains("no existe")))
+            Assert.True(Esperar(Function() Control(formulario, "Button2").Text = "Hacer la tarea"))
 
             ' With no closing text the name ends in the page count.
             HacerLaTarea(formulario, sinfinal, "")
@@ -121,6 +129,11 @@ Public Class Form1Tests
             Application.DoEvents()
             Assert.Equal(renombrados, Nombres(carpeta).Count(Function(n) n.EndsWith(" - 1 pág.pdf")))
             Assert.True(formulario.Visible)
+
+            ' Closing the window during a run lets the worker go on to the end.
+            HacerLaTarea(formulario, carpeta, "pág")
+            formulario.Close()
+            Assert.True(Threading.SpinWait.SpinUntil(Function() Nombres(carpeta).All(Function(n) n.EndsWith(" - 1 pág.pdf")), 20000))
         End Using
         Directory.Delete(carpeta, True)
     End Sub
