@@ -98,7 +98,7 @@ Public Class Form1
     Private Sub procesarunfichero(ByRef rutaalfichero As String)
         ponertexto(Me.Label3, idiom.Procesando + rutaalfichero)
         cantprocesados += 1
-        ponertexto(Me.Label2, idiom.Procesados + cantprocesados.ToString + idiom.De1 + canttotalficheros.ToString + idiom.Ficheros1)
+        ponertexto(Me.Label2, idiom.Procesados + cantprocesados.ToString + idiom.De + canttotalficheros.ToString + idiom.Ficheros)
         Dim nombresinext = Path.GetFileNameWithoutExtension(rutaalfichero)
         'Si se quiere poner un texto al final y ya el fichero acaba con esto, no se hace nada
         If nombresinext.EndsWith(comoterminar) And comoterminar.Length > 0 Then
@@ -178,8 +178,8 @@ Public Class Idiomas
     Public FinalPorDefecto As String
     Public Procesando As String
     Public Procesados As String
-    Public Ficheros1 As String
-    Public De1 As String
+    Public Ficheros As String
+    Public De As String
     Public Cancelar As String
     Public DondePdfs As String
 
@@ -193,8 +193,8 @@ Public Class Idiomas
             FinalPorDefecto = "pág"
             Procesando = "Procesando: "
             Procesados = "Procesados: "
-            Ficheros1 = " ficheros."
-            De1 = " de "
+            Ficheros = " ficheros."
+            De = " de "
             Cancelar = "Cancelar"
             DondePdfs = "Dónde están los ficheros pdf"
         Else
@@ -206,8 +206,8 @@ Public Class Idiomas
             FinalPorDefecto = "pag"
             Procesando = "Processing: "
             Procesados = "Processed: "
-            Ficheros1 = " files"
-            De1 = " of "
+            Ficheros = " files"
+            De = " of "
             Cancelar = "Cancel"
             DondePdfs = "Where are the pdf files"
         End If
