@@ -117,22 +117,22 @@ Public Class Form1
         'Si no se puede obtener el numero de paginas no se hace nada
         If numpags < 1 Then Exit Sub
 
-        Dim directoriosinsep As String
+        Dim separadordirectorio As String
         ' A root folder such as "C:\" already ends with the separator, so none is added.
         If Path.GetDirectoryName(rutaalfichero).EndsWith(Path.DirectorySeparatorChar.ToString) Then
-            directoriosinsep = ""
+            separadordirectorio = ""
         Else
-            directoriosinsep = Path.DirectorySeparatorChar.ToString
+            separadordirectorio = Path.DirectorySeparatorChar.ToString
         End If
-        Dim nombredestino As String = Path.GetDirectoryName(rutaalfichero) + directoriosinsep + nombresinext + " - " + numpags.ToString() + separador + comoterminar + "." + extensionpdf
-        Dim contais As Integer = 1
+        Dim nombredestino As String = Path.GetDirectoryName(rutaalfichero) + separadordirectorio + nombresinext + " - " + numpags.ToString() + separador + comoterminar + "." + extensionpdf
+        Dim contador As Integer = 1
 
         ' Adds a counter until the name is free. For "informe.pdf" with 12 pages and "pag", it
         ' tries "informe - 12 pag.pdf", then "informe_1 - 12 pag.pdf", then "informe_2 - 12
         ' pag.pdf".
         While My.Computer.FileSystem.FileExists(nombredestino)
-            nombredestino = Path.GetDirectoryName(rutaalfichero) + directoriosinsep + nombresinext + "_" + contais.ToString + " - " + numpags.ToString() + separador + comoterminar + "." + extensionpdf
-            contais += 1
+            nombredestino = Path.GetDirectoryName(rutaalfichero) + separadordirectorio + nombresinext + "_" + contador.ToString + " - " + numpags.ToString() + separador + comoterminar + "." + extensionpdf
+            contador += 1
         End While
 
         ' A file that can't be renamed, as one open in another program, keeps its name.
