@@ -78,7 +78,7 @@ Public Class Form1
         While i < lista.Count
             ' Cancel is only checked between files, so the current file always finishes.
             If parar = True Then Exit Sub
-            procesarunfichero(lista(i).ToString())
+            procesarunfichero(lista(i))
             i += 1
         End While
 
